@@ -29,11 +29,11 @@ Public Class cBonAchatMgr
             ' vouchers created today are excluded. FidelBonsUtilisables instead treats a missing
             ' date as no expiry.
             Return db.BonAchats.Any(Function(b) b.idFidelite = idFidel _
-                                                And b.dateExpiration <> Nothing _
+                                                And b.dateExpiration.HasValue _
                                                 AndAlso b.dateExpiration >= Now.Date _
                                                 AndAlso b.dateCreation < Now.Date _
                                                 AndAlso b.isUtilise = False _
-                                                AndAlso (b.montantMin >= montant Or b.montantMin = 0D))
+                                                AndAlso (b.montantMin <= montant Or b.montantMin = 0D))
         End Using
     End Function
 
@@ -51,7 +51,7 @@ Public Class cBonAchatMgr
             ' CheckValidity before using a voucher.
             Return db.BonAchats.Where(Function(x) x.idFidelite = idFidel _
                                                 And x.isUtilise = False _
-                                                And (x.dateExpiration = Nothing _
+                                                And (Not x.dateExpiration.HasValue _
                                                      OrElse x.dateExpiration >= Now.Date)).ToList
         End Using
     End Function

@@ -495,7 +495,7 @@ Public Class frmClient
         Dim validationStatus As String = ""
 
         pbMobileValidation.Visible = False
-        err.SetError(tbEmail, "")
+        err.SetError(tbTelMobile, "")
         Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
         Select Case defs.MobileValidationHandler(tbTelMobile.Text, validationErrMsg, validationStatus)
@@ -594,6 +594,13 @@ Public Class frmClient
 
     Private Sub btValidateMail_Click(sender As Object, e As EventArgs) Handles btValidateMail.Click
         ValidateMailWithExtension()
+    End Sub
+
+    Private Sub tbTelMobile_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles tbTelMobile.Validating
+        If Not ValidateMobile() Then
+            btOK.Enabled = False
+            e.Cancel = True
+        End If
     End Sub
 
     Private Sub tbEmail_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles tbEmail.Validating
