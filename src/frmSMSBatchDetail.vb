@@ -213,8 +213,8 @@ Public Class frmSMSBatchDetail
         Next
 
         'and combine temp list and main one
-        For Each val In toAdd
-            fidelPhones.Add(val.Key, val.Value)
+        For Each kv In toAdd
+            fidelPhones.Add(kv.Key, kv.Value)
         Next
 
         Return fidelPhones
