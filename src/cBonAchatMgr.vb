@@ -210,6 +210,7 @@ Public Class cBonAchatMgr
                     linecpt += 1
                     If skipFirstLine AndAlso linecpt = 1 Then
                         ' We skip the header line
+                        Importfile.ReadLine()
                     Else
                         aLine = Importfile.ReadLine.Split(";")
                         ' Every line needs exactly seven semicolon-separated fields, even when
