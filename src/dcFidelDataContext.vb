@@ -263,7 +263,8 @@ Public Class CarteFidel
         End Set
     End Property
 
-    <Column(Storage:="_printOpt", DbType:="Int NOT NULL")>
+    ' printOpt is also written by label requests (Utils.AddFidelPrint) while a card is open.
+    <Column(Storage:="_printOpt", DbType:="Int NOT NULL", UpdateCheck:=UpdateCheck.Never)>
     Public Property printOpt() As Integer
         Get
             Return _printOpt

@@ -10,10 +10,13 @@ Public MustInherit Class DbTest
         TestDb.Fresh()
     End Sub
 
+    Private cardCount As Integer
+
     ''' <summary>A card saved through the module's data context; returns its id.</summary>
     Protected Function AddCard(ByVal nom As String, ByVal prenom As String, Optional ByVal cp As String = Nothing, Optional ByVal mobile As String = Nothing, Optional ByVal txFixe As Decimal? = Nothing) As Integer
+        cardCount += 1
         Using dc As New dcFidelDataContext(gDBConfigMgr.cxString)
-            Dim c As New CarteFidel With {.intitule = 1S, .nom = nom, .prenom = prenom, .cp = cp, .mobile = mobile, .txFixe = txFixe, .adr = nom & " " & prenom, .idMag = 1, .dateCreation = Now}
+            Dim c As New CarteFidel With {.intitule = 1S, .nom = nom, .prenom = prenom, .cp = cp, .mobile = mobile, .txFixe = txFixe, .adr = cardCount & " rue de la Paix", .idMag = 1, .dateCreation = Now}
             dc.CarteFidels.InsertOnSubmit(c)
             dc.SubmitChanges()
             Return c.id

@@ -53,7 +53,7 @@ Public Class UiScript
                                                     End Try
                                                 End Sub))
             Else
-                Errors.Add("Unexpected dialog: " & f.GetType.Name & " " & f.Text & If(isMessage, " " & Messages.Last, ""))
+                Errors.Add("Unexpected dialog: " & f.Text & If(isMessage, ": " & Messages.Last, ""))
                 f.Close()
             End If
         Next
@@ -67,7 +67,7 @@ Public Class UiScript
 
     Public Sub Dispose() Implements IDisposable.Dispose
         timer.Dispose()
-        Assert.Empty(Errors)
+        Assert.True(Errors.Count = 0, String.Join(vbLf, Errors))
         Assert.True(Done, "Some dialogs were never shown")
     End Sub
 End Class

@@ -99,7 +99,8 @@ Namespace C1.Win.C1FlexGrid
                 .AllowUserToResizeRows = False
                 .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
             End With
-            AddHandler Dgv.CurrentCellChanged, Sub(s, e) RaiseEvent SelChange(Me, EventArgs.Empty)
+            ' Like the real grid, no SelChange for the cell the grid picks by itself when it is created.
+            AddHandler Dgv.CurrentCellChanged, Sub(s, e) If _selecting OrElse Dgv.ContainsFocus Then RaiseEvent SelChange(Me, EventArgs.Empty)
             AddHandler Dgv.CellDoubleClick, Sub(s As Object, e As DataGridViewCellEventArgs) If e.RowIndex >= 0 Then OnDoubleClick(EventArgs.Empty)
             AddHandler Dgv.CurrentCellDirtyStateChanged, Sub(s, e) If Dgv.IsCurrentCellDirty Then Dgv.CommitEdit(DataGridViewDataErrorContexts.Commit)
             AddHandler Dgv.Resize, Sub(s, e) UpdateLastCol()
@@ -123,6 +124,8 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
+        Private _selecting As Boolean
+
         ''' <summary>The selected row (0 when none).</summary>
         Public ReadOnly Property RowSel As Integer
             Get
@@ -143,7 +146,9 @@ Namespace C1.Win.C1FlexGrid
                 c = Dgv.Columns.Cast(Of DataGridViewColumn).FirstOrDefault(Function(x) x.Visible)
             End If
             If c Is Nothing Then Return
+            _selecting = True
             Dgv.CurrentCell = Dgv.Rows(row - 1).Cells(c.Index)
+            _selecting = False
         End Sub
 
         Public Property AllowEditing As Boolean
@@ -322,6 +327,8 @@ Namespace C1.Win.C1FlexGrid
             End Get
             Set(ByVal value As Integer)
                 Dim n As Integer = Math.Max(0, value - 1)
+                If n < _g.Dgv.Rows.Count Then _g.Dgv.CurrentCell = Nothing
+                If n = 0 Then _g.Dgv.Rows.Clear()
                 While _g.Dgv.Rows.Count > n
                     _g.Dgv.Rows.RemoveAt(_g.Dgv.Rows.Count - 1)
                 End While
