@@ -4,6 +4,7 @@
 Public MustInherit Class DbTest
     Protected Sub New()
         gGlobalOptions = New cGlobalOptions
+        gTxMgr.isConnected = True
         Syvoza.slFidele.defs.gSMSCode = Nothing
         Syvoza.slFidele.defs.MobileValidationHandler = Nothing
         Syvoza.slFidele.defs.MailValidationHandler = Nothing

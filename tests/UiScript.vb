@@ -36,6 +36,8 @@ Public Class UiScript
     End Property
 
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
+        ' A dialog shown again (the same form in a loop) is a new step.
+        seen.RemoveWhere(Function(x) Not x.Visible)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
             If Not f.Visible OrElse seen.Contains(f) Then Continue For
             seen.Add(f)
