@@ -35,7 +35,7 @@ Module Program
                 End Using
             Case "carte"
                 Using frm As New frmClient
-                    Console.WriteLine(frm.ShowDialog(CInt(a(0))))
+                    Console.WriteLine(frm.ShowDialog(CInt(a(0))).ToString)
                 End Using
             Case "caisse"
                 Caisse(a)
@@ -144,7 +144,11 @@ Module Program
 
     Private Sub PrintTicketFile()
         Dim port As String = ConfigurationManager.AppSettings("TicketPrinterPort")
-        If IO.File.Exists(port) Then Console.Write(IO.File.ReadAllText(port))
+        ' The example takes the ticket out of the printer: the next one starts on a blank page.
+        If IO.File.Exists(port) Then
+            Console.Write(IO.File.ReadAllText(port))
+            IO.File.Delete(port)
+        End If
     End Sub
 
     Private Function Dec(ByVal s As String) As Decimal
