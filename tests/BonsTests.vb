@@ -11,10 +11,6 @@ Public Class BonsTests
         End Using
     End Function
 
-    Private Function TicketText() As String
-        Return IO.File.ReadAllText(ConfigurationManager.AppSettings("TicketPrinterPort"))
-    End Function
-
     Private Function WriteCsv(ByVal ParamArray lines() As String) As String
         Dim file As String = IO.Path.GetFullPath("bons-test.csv")
         IO.File.WriteAllLines(file, lines)
@@ -107,11 +103,18 @@ Public Class BonsTests
         Assert.True(cBonAchatMgr.FidelHasUsableBons(idCarte, 100D))
     End Sub
 
+    ''' <summary>Two vouchers marked used by ticket 42.</summary>
+    Private Function UsedByTicket42() As BonAchat()
+        Dim bons As BonAchat() = {AddBon(Nothing, 5D), AddBon(Nothing, 6D)}
+        For Each b As BonAchat In bons
+            cBonAchatMgr.MarkAsUsed(b.Id, 42)
+        Next
+        Return bons
+    End Function
+
     <Fact>
     Public Sub J7_TicketVouchersAreUsedCancelledAndRestored()
-        Dim b1 As BonAchat = AddBon(Nothing, 5D), b2 As BonAchat = AddBon(Nothing, 6D)
-        cBonAchatMgr.MarkAsUsed(b1.Id, 42)
-        cBonAchatMgr.MarkAsUsed(b2.Id, 42)
+        Dim b1 As BonAchat = UsedByTicket42()(0)
         Assert.True(cBonAchatMgr.GetBonById(b1.Id).isUtilise)
         Assert.Equal(2, cBonAchatMgr.GetBonsUsedByTicketId(42).Count)
         cBonAchatMgr.AnnulationBonsVente(42)
@@ -124,11 +127,10 @@ Public Class BonsTests
 
     <Fact>
     Public Sub RestoreIsRefusedWholeWhenAVoucherWasUsedAgain()
-        Dim b1 As BonAchat = AddBon(Nothing, 5D), b2 As BonAchat = AddBon(Nothing, 6D)
-        cBonAchatMgr.MarkAsUsed(b1.Id, 42)
-        cBonAchatMgr.MarkAsUsed(b2.Id, 42)
+        Dim bons As BonAchat() = UsedByTicket42()
+        Dim b1 As BonAchat = bons(0)
         cBonAchatMgr.AnnulationBonsVente(42)
-        TestDb.Exec("UPDATE BonAchat SET isUtilise = 1 WHERE Id = @p0", b2.Id)
+        TestDb.Exec("UPDATE BonAchat SET isUtilise = 1 WHERE Id = @p0", bons(1).Id)
         Assert.False(cBonAchatMgr.RepriseBonsVente(42))
         Assert.False(cBonAchatMgr.GetBonById(b1.Id).isUtilise)
         Assert.Empty(cBonAchatMgr.GetBonsUsedByTicketId(42))

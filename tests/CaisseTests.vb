@@ -16,9 +16,12 @@ Public Class CaisseTests
                End Sub
     End Function
 
-    Private Function Choose(ByVal description As String) As Action(Of Syvoza.slCommun.frmList)
+    ''' <summary>Picks the card in the selection list, after noting how many cards it offered.</summary>
+    Private Function Choose(ByVal id As Integer, ByVal listed As List(Of Integer)) As Action(Of Syvoza.slCommun.frmList)
+        Dim description As String = CStr(TestDb.Exec("SELECT description FROM RechFidel WHERE id = @p0", id))
         Return Sub(f)
                    Dim lst As ListBox = f.Controls.OfType(Of ListBox).Single
+                   listed.Add(lst.Items.Count)
                    lst.SelectedIndex = lst.FindStringExact(description)
                    f.AcceptButton.PerformClick()
                End Sub
@@ -29,10 +32,6 @@ Public Class CaisseTests
                    Dim buttons As Button() = {f.btOK, f.btCancel, f.btRetry}
                    buttons.Single(Function(b) b.DialogResult = result).PerformClick()
                End Sub
-    End Function
-
-    Private Function TicketText() As String
-        Return IO.File.ReadAllText(ConfigurationManager.AppSettings("TicketPrinterPort"))
     End Function
 
     <Fact>
@@ -53,26 +52,12 @@ Public Class CaisseTests
         AddCard("Durand", "Marc")
         Dim listed As New List(Of Integer)
         Using ui As New UiScript, mgr As New cFidelMgr
-            ui.On(Search("mart")) _
-              .On(Of Syvoza.slCommun.frmList)(Sub(f)
-                                                  listed.Add(f.Controls.OfType(Of ListBox).Single.Items.Count)
-                                                  Choose(Line2(paul))(f)
-                                              End Sub) _
-              .On(Answer(DialogResult.Retry)) _
-              .On(Of Syvoza.slCommun.frmList)(Sub(f)
-                                                  listed.Add(f.Controls.OfType(Of ListBox).Single.Items.Count)
-                                                  Choose(Line2(anne))(f)
-                                              End Sub) _
-              .On(Answer(DialogResult.OK))
+            ui.On(Search("mart")).On(Choose(paul, listed)).On(Answer(DialogResult.Retry)).On(Choose(anne, listed)).On(Answer(DialogResult.OK))
             Assert.True(mgr.RechFidel())
             Assert.Equal(anne, mgr.CurrentFidelId)
         End Using
         Assert.Equal({2, 1}, listed)
     End Sub
-
-    Private Function Line2(ByVal id As Integer) As String
-        Return CStr(TestDb.Exec("SELECT description FROM RechFidel WHERE id = @p0", id))
-    End Function
 
     <Fact>
     Public Sub NameSearchWithOneOrNoMatch()

@@ -14,6 +14,11 @@ Public Module TestDb
         Next
     End Sub
 
+    ''' <summary>What the ticket printer has printed.</summary>
+    Public Function TicketText() As String
+        Return IO.File.ReadAllText(ConfigurationManager.AppSettings("TicketPrinterPort"))
+    End Function
+
     Public Function Exec(ByVal sql As String, ByVal ParamArray values() As Object) As Object
         Using cn As DbConnection = gDBConfigMgr.CreateConnection()
             cn.Open()
