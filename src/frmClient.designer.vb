@@ -242,7 +242,6 @@ Partial Class frmClient
         '
         'btOK
         '
-        Me.btOK.DialogResult = System.Windows.Forms.DialogResult.OK
         resources.ApplyResources(Me.btOK, "btOK")
         Me.btOK.Name = "btOK"
         '

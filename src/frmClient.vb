@@ -200,8 +200,8 @@ Public Class frmClient
 
         If gModuleExtFidel IsNot Nothing AndAlso gModuleExtFidel.IsInternalNumMandatory AndAlso tbNumInterne.Text.Length = 0 Then
             SyvozaMessage.Show("Le numéro de carte est obligatoire.", My.Resources.TxtCarteDeFidelite, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
-            ' btOK closes the dialog with OK by default. Setting None keeps it open so the user
-            ' can correct the fields.
+            ' btOK closes the dialog only through the OK set at the end of this sub. None keeps it
+            ' open so the user can correct the fields.
             Me.DialogResult = DialogResult.None
             Return
         End If
@@ -323,6 +323,8 @@ Public Class frmClient
             Else
                 SyvozaMessage.Show(String.Format(My.Resources.ErrorErreurDeCreationDuClient0, ex.Message), My.Resources.TxtCarteDeFidelite, SyvozaMessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            ' The temporary number is not kept: the next OK takes a new one.
+            If resetAdr Then tbAdresse.Value = DBNull.Value
             Me.DialogResult = DialogResult.None
             Return
         End Try

@@ -58,7 +58,6 @@ Partial Class  frmSMSModelEdit
         '
         'btOK
         '
-        Me.btOK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btOK.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.btOK.ImeMode = System.Windows.Forms.ImeMode.NoControl
         Me.btOK.Location = New System.Drawing.Point(445, 283)

@@ -49,7 +49,7 @@ Public Class frmSMSModelEdit
     Private Sub btOK_Click(sender As Object, e As EventArgs) Handles btOK.Click
         If String.IsNullOrEmpty(txtSMSContent.Text) OrElse String.IsNullOrEmpty(tbModelName.Text) Then
             SyvozaMessage.Show("Vous devez entrer tous les éléments du SMS", "Edition de modèle de SMS")
-            ' Keeps the dialog open, since btOK otherwise closes it with OK.
+            ' Keeps the dialog open: btOK closes it only with the OK set at the end of this sub.
             DialogResult = DialogResult.None
             Exit Sub
         End If
@@ -78,6 +78,7 @@ Public Class frmSMSModelEdit
                 gGlobalOptions.Save()
             End If
         End If
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub btAddKeywork_Click(sender As Object, e As EventArgs) Handles btAddKeywork.Click

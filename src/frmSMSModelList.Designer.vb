@@ -159,7 +159,6 @@ Partial Class frmSMSModelList
         '
         'btSend
         '
-        Me.btSend.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btSend.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.btSend.ImeMode = System.Windows.Forms.ImeMode.NoControl
         Me.btSend.Location = New System.Drawing.Point(370, 317)

@@ -63,7 +63,7 @@ Public Class frmSMSModelList
     Private Sub ValidateDialog()
         If String.IsNullOrEmpty(tbBatchName.Text) Then
             SyvozaMessage.Show("Vous devez entrer un nom pour l'envoi", "Envoi de SMS")
-            ' btSend carries DialogResult.OK, so resetting it to None keeps the dialog open.
+            ' btSend closes the dialog only with the OK set at the end of this sub, so None keeps it open.
             Me.DialogResult = System.Windows.Forms.DialogResult.None
             Exit Sub
         End If
@@ -77,6 +77,7 @@ Public Class frmSMSModelList
             ' same value as an unscheduled send.
             If _dateEnvoi < Now.Date Then _dateEnvoi = Date.MinValue
         End If
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub RefreshContent()

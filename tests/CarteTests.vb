@@ -1,12 +1,12 @@
 Public Class CarteTests
     Inherits DbTest
 
-    Private Function Edit(ByVal act As Action(Of frmClient), Optional ByVal id As Integer = 0, Optional ByVal messages As Integer = 0) As UiScript
-        Dim ui As New UiScript
-        ui.On(act)
-        For i As Integer = 1 To messages
-            ui.Message()
-        Next
+    Private Function Edit(ByVal act As Action(Of frmClient), Optional ByVal id As Integer = 0) As UiScript
+        Return Edit(New UiScript().On(act), id)
+    End Function
+
+    ''' <summary>Opens the card dialog, driven by the steps of ui.</summary>
+    Private Function Edit(ByVal ui As UiScript, Optional ByVal id As Integer = 0) As UiScript
         Using frm As New frmClient
             If id = 0 Then frm.ShowDialog() Else frm.ShowDialog(id)
         End Using
@@ -81,23 +81,46 @@ Public Class CarteTests
     End Sub
 
     <Fact>
+    Public Sub RefusedSaveKeepsTheDialogAndItsInputUntilOkSaves()
+        Dim ui As New UiScript
+        ui.On(Of frmClient)(Sub(f)
+                                f.tbPrenom.Text = "Anne"
+                                f.ValidateChildren()
+                                f.btOK.PerformClick()
+                            End Sub).Message()
+        ui.Again(Of frmClient)(Sub(f)
+                                   Assert.Equal({"Anne", ""}, {f.tbPrenom.Text, f.tbAdresse.Text})
+                                   f.tbNom.Text = "Martin"
+                                   f.ValidateChildren()
+                                   f.btOK.PerformClick()
+                               End Sub)
+        Edit(ui)
+        Assert.StartsWith(String.Format(Syvoza.slFidele.My.Resources.ErrorErreurDeCreationDuClient0, ""), ui.Messages.Single)
+        Assert.Equal({"Martin", "Anne", "Non renseigné (1)"}, {Card(1).nom, Card(1).prenom, Card(1).adr})
+    End Sub
+
+    <Fact>
     Public Sub BirthDateIsCheckedBeforeSaving()
-        Dim ui As UiScript = Edit(Sub(f)
-                                      f.tbNom.Text = "Martin"
-                                      f.tbJourNaiss.Text = "30"
-                                      f.tbMoisNaiss.Text = "2"
-                                      f.ValidateChildren()
-                                      f.btOK.PerformClick()
-                                      Assert.Equal(DialogResult.None, f.DialogResult)
-                                      f.tbJourNaiss.Text = "29"
-                                      f.tbAnneeNaiss.Text = "999"
-                                      f.ValidateChildren()
-                                      f.btOK.PerformClick()
-                                      Assert.Equal(DialogResult.None, f.DialogResult)
-                                      f.tbAnneeNaiss.Text = ""
-                                      f.ValidateChildren()
-                                      f.btOK.PerformClick()
-                                  End Sub, messages:=2)
+        Dim ui As New UiScript
+        ui.On(Of frmClient)(Sub(f)
+                                f.tbNom.Text = "Martin"
+                                f.tbJourNaiss.Text = "30"
+                                f.tbMoisNaiss.Text = "2"
+                                f.ValidateChildren()
+                                f.btOK.PerformClick()
+                            End Sub).Message()
+        ui.Again(Of frmClient)(Sub(f)
+                                   f.tbJourNaiss.Text = "29"
+                                   f.tbAnneeNaiss.Text = "999"
+                                   f.ValidateChildren()
+                                   f.btOK.PerformClick()
+                               End Sub).Message()
+        ui.Again(Of frmClient)(Sub(f)
+                                   f.tbAnneeNaiss.Text = ""
+                                   f.ValidateChildren()
+                                   f.btOK.PerformClick()
+                               End Sub)
+        Edit(ui)
         Assert.Equal({Syvoza.slFidele.My.Resources.ErrorLaDateDeNaissanceEstInvalide, Syvoza.slFidele.My.Resources.ErrorLAnneeDeNaissanceDoitEtreSur4Chiffres}, ui.Messages)
         Assert.Equal(229S, Card(1).moisNaiss)
         Assert.False(Card(1).anneeNaiss.HasValue)
@@ -105,20 +128,25 @@ Public Class CarteTests
 
     <Fact>
     Public Sub MandatoryFieldsFollowTheOptions()
-        Dim ui As UiScript = Edit(Sub(f)
-                                      f.tbNom.Text = "Martin"
-                                      f.ValidateChildren()
-                                      For Each force As Action(Of Boolean) In {Sub(v) gGlobalOptions.FidelForceAdr = v, Sub(v) gGlobalOptions.FidelForceMobile = v, Sub(v) gGlobalOptions.FidelForceMail = v, Sub(v) gGlobalOptions.FidelForceMailOrMobile = v}
-                                          force(True)
-                                          f.btOK.PerformClick()
-                                          Assert.Equal(DialogResult.None, f.DialogResult)
-                                          force(False)
-                                      Next
-                                      gGlobalOptions.FidelForceMailOrMobile = True
-                                      f.tbEmail.Text = "anne@exemple.fr"
-                                      f.ValidateChildren()
-                                      f.btOK.PerformClick()
-                                  End Sub, messages:=4)
+        Dim ui As New UiScript
+        ui.On(Of frmClient)(Sub(f)
+                                f.tbNom.Text = "Martin"
+                                f.ValidateChildren()
+                            End Sub)
+        For Each force As Action(Of Boolean) In {Sub(v) gGlobalOptions.FidelForceAdr = v, Sub(v) gGlobalOptions.FidelForceMobile = v, Sub(v) gGlobalOptions.FidelForceMail = v, Sub(v) gGlobalOptions.FidelForceMailOrMobile = v}
+            ui.Again(Of frmClient)(Sub(f)
+                                       force(True)
+                                       f.btOK.PerformClick()
+                                       force(False)
+                                   End Sub).Message()
+        Next
+        ui.Again(Of frmClient)(Sub(f)
+                                   gGlobalOptions.FidelForceMailOrMobile = True
+                                   f.tbEmail.Text = "anne@exemple.fr"
+                                   f.ValidateChildren()
+                                   f.btOK.PerformClick()
+                               End Sub)
+        Edit(ui)
         Assert.Equal(Enumerable.Repeat(Syvoza.slFidele.My.Resources.ErrorLesChampsMarquesEnGrasSontObligatoires, 4), ui.Messages)
         Assert.Equal("anne@exemple.fr", Card(1).email)
     End Sub

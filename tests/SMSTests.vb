@@ -36,7 +36,8 @@ Public Class SMSTests
                                           Assert.Single(f.lstSMSModel.Items)
                                           f.btCancel.PerformClick()
                                       End Sub) _
-              .On(Of frmSMSModelEdit)(Sub(f)
+              .On(Of frmSMSModelEdit)(Sub(f) f.btOK.PerformClick()).Message() _
+              .Again(Of frmSMSModelEdit)(Sub(f)
                                           f.tbModelName.Text = "Anniversaire"
                                           f.txtSMSContent.Text = "Bonjour [interne]" & vbCrLf
                                           f.txtSMSContent.SelectionStart = 8
@@ -55,6 +56,7 @@ Public Class SMSTests
                                           f.btOK.PerformClick()
                                       End Sub)
             frm.ShowDialog(False)
+            Assert.Equal("Vous devez entrer tous les éléments du SMS", ui.Messages.Single)
         End Using
         Assert.Equal("17", nbrCars)
         Assert.Equal("(2 SMS)", nbrSMS)
@@ -88,13 +90,14 @@ Public Class SMSTests
                                           Assert.Equal("Bonjour <Prenom>", f.txtSMSContent.Text)
                                           f.tbBatchName.Text = ""
                                           f.btSend.PerformClick()
-                                          Assert.True(f.Visible)
+                                      End Sub).Message() _
+              .Again(Of frmSMSModelList)(Sub(f)
                                           f.tbBatchName.Text = "Soldes d'hiver"
                                           f.chkDelaySend.Checked = True
                                           f.dtpDate.Value = Now.Date.AddDays(2)
                                           f.dtpTime.Value = Now.Date.AddHours(9).AddMinutes(30)
                                           f.btSend.PerformClick()
-                                      End Sub).Message()
+                                      End Sub)
             Assert.Equal(DialogResult.OK, frm.ShowDialog(True))
             Dim batch As SMSBatch = frm.Result()
             Assert.Equal(soldes, batch.idModele)
