@@ -60,7 +60,14 @@ Module Program
                 End If
             Case "bon-utiliser"
                 cBonAchatMgr.MarkAsUsed(CInt(a(0)), CInt(a(1)))
-                PrintBons(cBonAchatMgr.GetBonsUsedByTicketId(CInt(a(1))))
+                Dim bonsTicket As List(Of BonAchat) = cBonAchatMgr.GetBonsUsedByTicketId(CInt(a(1)))
+                PrintBons(bonsTicket)
+                ' La partie du ticket de vente qui liste les bons utilisés sur ce ticket.
+                Using tp As New cTicketPrinter
+                    cBonAchatMgr.PrintTicket(tp, bonsTicket)
+                    tp.EndTicket()
+                End Using
+                PrintTicketFile()
             Case "vente-annuler"
                 cBonAchatMgr.AnnulationBonsVente(CInt(a(0)))
                 PrintBons(cBonAchatMgr.GetBonsUsedByTicketId(CInt(a(0))))
