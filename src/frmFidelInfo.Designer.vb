@@ -74,156 +74,156 @@ Partial Class frmFidelInfo
         '
         Me.lblAdresse.Name = "lblAdresse"
         Me.lblAdresse.Location = New System.Drawing.Point(150, 32)
-        Me.lblAdresse.Size = New System.Drawing.Size(298, 45)
+        Me.lblAdresse.Size = New System.Drawing.Size(298, 65)
         '
         'lblTelT
         '
         Me.lblTelT.Name = "lblTelT"
-        Me.lblTelT.Location = New System.Drawing.Point(12, 80)
+        Me.lblTelT.Location = New System.Drawing.Point(12, 100)
         Me.lblTelT.Size = New System.Drawing.Size(132, 17)
         Me.lblTelT.Text = "Téléphone :"
         '
         'lblTel
         '
         Me.lblTel.Name = "lblTel"
-        Me.lblTel.Location = New System.Drawing.Point(150, 80)
+        Me.lblTel.Location = New System.Drawing.Point(150, 100)
         Me.lblTel.Size = New System.Drawing.Size(298, 17)
         '
         'lblMobileT
         '
         Me.lblMobileT.Name = "lblMobileT"
-        Me.lblMobileT.Location = New System.Drawing.Point(12, 100)
+        Me.lblMobileT.Location = New System.Drawing.Point(12, 120)
         Me.lblMobileT.Size = New System.Drawing.Size(132, 17)
         Me.lblMobileT.Text = "Mobile :"
         '
         'lblMobile
         '
         Me.lblMobile.Name = "lblMobile"
-        Me.lblMobile.Location = New System.Drawing.Point(150, 100)
+        Me.lblMobile.Location = New System.Drawing.Point(150, 120)
         Me.lblMobile.Size = New System.Drawing.Size(298, 17)
         '
         'lblEmailT
         '
         Me.lblEmailT.Name = "lblEmailT"
-        Me.lblEmailT.Location = New System.Drawing.Point(12, 120)
+        Me.lblEmailT.Location = New System.Drawing.Point(12, 140)
         Me.lblEmailT.Size = New System.Drawing.Size(132, 17)
         Me.lblEmailT.Text = "E-mail :"
         '
         'lblEmail
         '
         Me.lblEmail.Name = "lblEmail"
-        Me.lblEmail.Location = New System.Drawing.Point(150, 120)
+        Me.lblEmail.Location = New System.Drawing.Point(150, 140)
         Me.lblEmail.Size = New System.Drawing.Size(298, 17)
         '
         'lblCreationT
         '
         Me.lblCreationT.Name = "lblCreationT"
-        Me.lblCreationT.Location = New System.Drawing.Point(12, 140)
+        Me.lblCreationT.Location = New System.Drawing.Point(12, 160)
         Me.lblCreationT.Size = New System.Drawing.Size(132, 17)
         Me.lblCreationT.Text = "Créée le :"
         '
         'lblCreation
         '
         Me.lblCreation.Name = "lblCreation"
-        Me.lblCreation.Location = New System.Drawing.Point(150, 140)
+        Me.lblCreation.Location = New System.Drawing.Point(150, 160)
         Me.lblCreation.Size = New System.Drawing.Size(298, 17)
         '
         'lblPassagesT
         '
         Me.lblPassagesT.Name = "lblPassagesT"
-        Me.lblPassagesT.Location = New System.Drawing.Point(12, 160)
+        Me.lblPassagesT.Location = New System.Drawing.Point(12, 180)
         Me.lblPassagesT.Size = New System.Drawing.Size(132, 17)
         Me.lblPassagesT.Text = "Passages :"
         '
         'lblPassages
         '
         Me.lblPassages.Name = "lblPassages"
-        Me.lblPassages.Location = New System.Drawing.Point(150, 160)
+        Me.lblPassages.Location = New System.Drawing.Point(150, 180)
         Me.lblPassages.Size = New System.Drawing.Size(298, 17)
         '
         'lblArticlesT
         '
         Me.lblArticlesT.Name = "lblArticlesT"
-        Me.lblArticlesT.Location = New System.Drawing.Point(12, 180)
+        Me.lblArticlesT.Location = New System.Drawing.Point(12, 200)
         Me.lblArticlesT.Size = New System.Drawing.Size(132, 17)
         Me.lblArticlesT.Text = "Articles :"
         '
         'lblArticles
         '
         Me.lblArticles.Name = "lblArticles"
-        Me.lblArticles.Location = New System.Drawing.Point(150, 180)
+        Me.lblArticles.Location = New System.Drawing.Point(150, 200)
         Me.lblArticles.Size = New System.Drawing.Size(298, 17)
         '
         'lblMontantT
         '
         Me.lblMontantT.Name = "lblMontantT"
-        Me.lblMontantT.Location = New System.Drawing.Point(12, 200)
+        Me.lblMontantT.Location = New System.Drawing.Point(12, 220)
         Me.lblMontantT.Size = New System.Drawing.Size(132, 17)
         Me.lblMontantT.Text = "Montant des achats :"
         '
         'lblMontant
         '
         Me.lblMontant.Name = "lblMontant"
-        Me.lblMontant.Location = New System.Drawing.Point(150, 200)
+        Me.lblMontant.Location = New System.Drawing.Point(150, 220)
         Me.lblMontant.Size = New System.Drawing.Size(298, 17)
         '
         'lblStatutT
         '
         Me.lblStatutT.Name = "lblStatutT"
-        Me.lblStatutT.Location = New System.Drawing.Point(12, 220)
+        Me.lblStatutT.Location = New System.Drawing.Point(12, 240)
         Me.lblStatutT.Size = New System.Drawing.Size(132, 17)
         Me.lblStatutT.Text = "Fidélité :"
         '
         'lblStatut
         '
         Me.lblStatut.Name = "lblStatut"
-        Me.lblStatut.Location = New System.Drawing.Point(150, 220)
+        Me.lblStatut.Location = New System.Drawing.Point(150, 240)
         Me.lblStatut.Size = New System.Drawing.Size(298, 17)
         '
         'lblFormuleT
         '
         Me.lblFormuleT.Name = "lblFormuleT"
-        Me.lblFormuleT.Location = New System.Drawing.Point(12, 240)
+        Me.lblFormuleT.Location = New System.Drawing.Point(12, 260)
         Me.lblFormuleT.Size = New System.Drawing.Size(132, 17)
         Me.lblFormuleT.Text = "Formule :"
         '
         'lblFormule
         '
         Me.lblFormule.Name = "lblFormule"
-        Me.lblFormule.Location = New System.Drawing.Point(150, 240)
+        Me.lblFormule.Location = New System.Drawing.Point(150, 260)
         Me.lblFormule.Size = New System.Drawing.Size(298, 17)
         '
         'lblRemiseT
         '
         Me.lblRemiseT.Name = "lblRemiseT"
-        Me.lblRemiseT.Location = New System.Drawing.Point(12, 260)
+        Me.lblRemiseT.Location = New System.Drawing.Point(12, 280)
         Me.lblRemiseT.Size = New System.Drawing.Size(132, 17)
         Me.lblRemiseT.Text = "Remise :"
         '
         'lblRemise
         '
         Me.lblRemise.Name = "lblRemise"
-        Me.lblRemise.Location = New System.Drawing.Point(150, 260)
+        Me.lblRemise.Location = New System.Drawing.Point(150, 280)
         Me.lblRemise.Size = New System.Drawing.Size(298, 17)
         '
         'lblUtilisablesT
         '
         Me.lblUtilisablesT.Name = "lblUtilisablesT"
-        Me.lblUtilisablesT.Location = New System.Drawing.Point(12, 285)
+        Me.lblUtilisablesT.Location = New System.Drawing.Point(12, 305)
         Me.lblUtilisablesT.Size = New System.Drawing.Size(212, 17)
         Me.lblUtilisablesT.Text = "Bons d'achat utilisables :"
         '
         'lblDepassesT
         '
         Me.lblDepassesT.Name = "lblDepassesT"
-        Me.lblDepassesT.Location = New System.Drawing.Point(236, 285)
+        Me.lblDepassesT.Location = New System.Drawing.Point(236, 305)
         Me.lblDepassesT.Size = New System.Drawing.Size(212, 17)
         Me.lblDepassesT.Text = "Bons d'achat expirés :"
         '
         'lbBonsUtilisables
         '
         Me.lbBonsUtilisables.Name = "lbBonsUtilisables"
-        Me.lbBonsUtilisables.Location = New System.Drawing.Point(12, 303)
+        Me.lbBonsUtilisables.Location = New System.Drawing.Point(12, 323)
         Me.lbBonsUtilisables.Size = New System.Drawing.Size(212, 82)
         Me.lbBonsUtilisables.IntegralHeight = False
         Me.lbBonsUtilisables.TabIndex = 3
@@ -231,7 +231,7 @@ Partial Class frmFidelInfo
         'lbBonsDepasses
         '
         Me.lbBonsDepasses.Name = "lbBonsDepasses"
-        Me.lbBonsDepasses.Location = New System.Drawing.Point(236, 303)
+        Me.lbBonsDepasses.Location = New System.Drawing.Point(236, 323)
         Me.lbBonsDepasses.Size = New System.Drawing.Size(212, 82)
         Me.lbBonsDepasses.IntegralHeight = False
         Me.lbBonsDepasses.TabIndex = 4
@@ -240,7 +240,7 @@ Partial Class frmFidelInfo
         '
         Me.btOK.Name = "btOK"
         Me.btOK.DialogResult = System.Windows.Forms.DialogResult.OK
-        Me.btOK.Location = New System.Drawing.Point(104, 397)
+        Me.btOK.Location = New System.Drawing.Point(104, 417)
         Me.btOK.Size = New System.Drawing.Size(110, 27)
         Me.btOK.TabIndex = 0
         Me.btOK.Text = "Valider"
@@ -249,16 +249,16 @@ Partial Class frmFidelInfo
         '
         Me.btCancel.Name = "btCancel"
         Me.btCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.btCancel.Location = New System.Drawing.Point(222, 397)
+        Me.btCancel.Location = New System.Drawing.Point(222, 417)
         Me.btCancel.Size = New System.Drawing.Size(110, 27)
         Me.btCancel.TabIndex = 1
-        Me.btCancel.Text = "Vente sans carte"
+        Me.btCancel.Text = "Annuler"
         '
         'btRetry
         '
         Me.btRetry.Name = "btRetry"
         Me.btRetry.DialogResult = System.Windows.Forms.DialogResult.Retry
-        Me.btRetry.Location = New System.Drawing.Point(340, 397)
+        Me.btRetry.Location = New System.Drawing.Point(340, 417)
         Me.btRetry.Size = New System.Drawing.Size(110, 27)
         Me.btRetry.TabIndex = 2
         Me.btRetry.Text = "Pas ce client"
@@ -269,7 +269,7 @@ Partial Class frmFidelInfo
         Me.CancelButton = Me.btCancel
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(460, 436)
+        Me.ClientSize = New System.Drawing.Size(460, 456)
         Me.Controls.Add(Me.btRetry)
         Me.Controls.Add(Me.btCancel)
         Me.Controls.Add(Me.btOK)

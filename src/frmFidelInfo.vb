@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Fiche d'une carte de fidélité : le client, son état de fidélité et ses bons d'achat.
-''' OK prend la carte, Cancel fait la vente sans carte, Retry écarte ce client.
+''' OK prend la carte, Cancel (Annuler) retire la remise et revient à la recherche de la carte,
+''' Retry écarte ce client.
 ''' </summary>
 Public Class frmFidelInfo
     Private carte As CarteFidel

@@ -51,6 +51,8 @@ Public Class ucFidelAucun
             Next
         End If
         If total = 0 Then Return ""
+        ' Les imprimantes ticket ASCII n'impriment pas les lettres accentuées.
+        If forTicket AndAlso gTicketOptMgr.ForceASCIIPrinter Then Return String.Format("Remise fidelite : {0:c}", total)
         Return String.Format("Remise fidélité : {0:c}", total)
     End Function
 

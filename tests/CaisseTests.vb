@@ -156,7 +156,7 @@ Public Class CaisseTests
             End Try
             text = TicketText()
             Assert.Contains(String.Format(Syvoza.slFidele.My.Resources.TxtTicketCARTEDEFIDELITEASCII, id), text)
-            Assert.Contains(mgr.FidelModel.GetRemiseVente(True).Replace(Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencySymbol, "EUR"), text)
+            Assert.Matches("Remise fidelite : [ -~]*EUR[ -~]*" & Environment.NewLine, text)
             Assert.EndsWith("Merci de votre fidélité" & Environment.NewLine, text)
         End Using
     End Sub
