@@ -63,11 +63,7 @@ Module Program
                 Dim bonsTicket As List(Of BonAchat) = cBonAchatMgr.GetBonsUsedByTicketId(CInt(a(1)))
                 PrintBons(bonsTicket)
                 ' La partie du ticket de vente qui liste les bons utilisés sur ce ticket.
-                Using tp As New cTicketPrinter
-                    cBonAchatMgr.PrintTicket(tp, bonsTicket)
-                    tp.EndTicket()
-                End Using
-                PrintTicketFile()
+                PrintSaleTicket(Sub(tp) cBonAchatMgr.PrintTicket(tp, bonsTicket))
             Case "vente-annuler"
                 cBonAchatMgr.AnnulationBonsVente(CInt(a(0)))
                 PrintBons(cBonAchatMgr.GetBonsUsedByTicketId(CInt(a(0))))
@@ -135,10 +131,17 @@ Module Program
             For Each l As ligneVente In lines.Values
                 Console.WriteLine("{0} : remise {1:0.00}, prix {2:0.00}", l.description, l.remise, l.pVendu)
             Next
-            Using tp As New cTicketPrinter
-                mgr.PrintTicket(tp)
-                tp.EndTicket()
-            End Using
+            PrintSaleTicket(AddressOf mgr.PrintTicket)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Imprime une partie du ticket de vente, termine le ticket et l'affiche.
+    ''' </summary>
+    Private Sub PrintSaleTicket(ByVal print As Action(Of cTicketPrinter))
+        Using tp As New cTicketPrinter
+            print(tp)
+            tp.EndTicket()
         End Using
         PrintTicketFile()
     End Sub

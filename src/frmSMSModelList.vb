@@ -63,7 +63,8 @@ Public Class frmSMSModelList
     Private Sub ValidateDialog()
         If String.IsNullOrEmpty(tbBatchName.Text) Then
             SyvozaMessage.Show("Vous devez entrer un nom pour l'envoi", "Envoi de SMS")
-            ' btSend closes the dialog only with the OK set at the end of this sub, so None keeps it open.
+            ' btSend closes the dialog only with the OK set at the end of this sub, so None keeps
+            ' it open.
             Me.DialogResult = System.Windows.Forms.DialogResult.None
             Exit Sub
         End If
