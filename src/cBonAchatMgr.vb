@@ -433,9 +433,9 @@ Public Class cBonAchatMgr
                     End If
                     tp.LineFeed()
                     If Not bon.dateExpiration Is Nothing Then
-                        ' Validity is printed from tomorrow, matching the rule that a voucher
-                        ' cannot be used on its creation day.
-                        tp.PrintLn(String.Format("Valable du {0:d} au {1:d}", Now.Date.AddDays(1), bon.dateExpiration))
+                        ' Validity is printed from the day after creation, matching the rule that a
+                        ' voucher cannot be used on its creation day.
+                        tp.PrintLn(String.Format("Valable du {0:d} au {1:d}", bon.dateCreation.Date.AddDays(1), bon.dateExpiration))
                         tp.LineFeed()
                     End If
 

@@ -49,6 +49,7 @@ Public Class cFidelMgr
 
                 fidelName = String.Format("{0} {1} {2}", Syvoza.slCommun.Utils.GetIntitule(fidel.intitule), fidel.prenom, fidel.nom)
                 ' The mobile number takes precedence over the fixed number.
+                telNumber = ""
                 If Not String.IsNullOrEmpty(fidel.mobile) Then
                     telNumber = fidel.mobile
                     Return
@@ -237,7 +238,7 @@ Public Class cFidelMgr
                                     ' not shown again.
                                     If cView.Count = 0 Then Exit While
                                 End If
-                                cView.Sort = "nom"
+                                cView.Sort = "description"
                             Else
                                 ' fId = 0
                             End If

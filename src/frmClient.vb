@@ -139,9 +139,9 @@ Public Class frmClient
                     If txFixeValue = 0 Then
                         txFixeIndex = 0
                     Else
-                        ' The stored fraction is looked up by its percent text. No exact match
-                        ' falls back to "<Aucun>".
-                        txFixeIndex = cbTauxFixe.FindStringExact(txFixeValue.ToString("p"))
+                        ' The stored fraction is looked up by the value of each rate, read as
+                        ' ValidateForm reads it. No match falls back to "<Aucun>".
+                        txFixeIndex = cbTauxFixe.Items.Cast(Of String).ToList.FindIndex(1, Function(s) CDec(s.Replace("%", "").Trim) / 100 = currentFidel.txFixe.Value)
                         If txFixeIndex < 0 Then
                             txFixeIndex = 0
                         End If
@@ -560,7 +560,8 @@ Public Class frmClient
     Private Sub frmClient0_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.F8 Then
             Me.ActiveControl = btOK
-            ValidateForm()
+            ' A field that refuses its value disables OK; F8, like OK, then saves nothing.
+            If btOK.Enabled Then ValidateForm()
             e.Handled = True
         ElseIf e.KeyCode = Keys.F2 AndAlso Not defs.FidelDetailCallback Is Nothing Then
             btDetails.PerformClick()
@@ -595,7 +596,9 @@ Public Class frmClient
     End Sub
 
     Private Sub btValidateMail_Click(sender As Object, e As EventArgs) Handles btValidateMail.Click
-        ValidateMailWithExtension()
+        ' The button is shown for a mail or a mobile handler in Manual mode: each handler given runs.
+        If defs.MailValidationHandler IsNot Nothing Then ValidateMailWithExtension()
+        If defs.MobileValidationHandler IsNot Nothing AndAlso defs.mobileValidationMode = defs.MailAndMobileValidation.Manual Then ValidateMobileWithExtension()
     End Sub
 
     Private Sub tbTelMobile_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles tbTelMobile.Validating

@@ -226,7 +226,11 @@ Public Class frmMergeFidel
         End If
 
         Try
-            Using myDC As New dcFidelDataContext(gDBConfigMgr.cxString)
+            Using myDC As New dcFidelDataContext(gDBConfigMgr.cxString), cn As Common.DbConnection = myDC.Connection
+                ' The whole merge is one transaction: a failed command leaves both cards as they were,
+                ' as closing the connection undoes what was not committed.
+                cn.Open()
+                myDC.Transaction = cn.BeginTransaction()
                 Dim fich1 As CarteFidel = myDC.CarteFidels.First(Function(f) f.id = idFiche1)
                 Dim fich2 As CarteFidel = myDC.CarteFidels.First(Function(f) f.id = idFiche2)
 
@@ -294,7 +298,8 @@ Public Class frmMergeFidel
                 fich2.totMontant += fich1.totMontant
 
                 ' The copied fields and summed counters are saved first. The ExecuteCommand calls
-                ' below go straight to the database and are not part of SubmitChanges.
+                ' below go straight to the database and are not part of SubmitChanges, but they run
+                ' in the same transaction.
                 myDC.SubmitChanges()
 
                 'Pour la gestion sur l'exe on peut avoir des tickets ou la fiche1 à été utilisé
@@ -304,6 +309,7 @@ Public Class frmMergeFidel
 
                 'suppression de la fiche 1
                 myDC.ExecuteCommand("delete from cartefidel where id = {0}", idFiche1)
+                myDC.Transaction.Commit()
 
             End Using
         Catch ex As Exception

@@ -94,7 +94,7 @@ Public Class frmSMSBatchDetail
 #Region "Grid Data filling"
     Protected Overrides Function FillGrid() As Integer
 
-        Dim sms As New com.esendex.sdk.sent.SentService("sms-account@mail.example", "YOUR_SMS_PASSWORD")
+        Dim sms As New com.esendex.sdk.sent.SentService(System.Configuration.ConfigurationManager.AppSettings("EsendexUser"), System.Configuration.ConfigurationManager.AppSettings("EsendexPassword"))
 
         ' The cards are kept so that SaveDataToCarteFidel can change the same tracked entities and
         ' db.SubmitChanges can write them.
@@ -124,13 +124,12 @@ Public Class frmSMSBatchDetail
 
                     row.Item(colDef.isWaiting) = True
 
-                Case MessageStatus.Delivered
+                Case MessageStatus.Delivered, MessageStatus.Read
                     row.Item(colDef.isSuccess) = True
 
                 ' Every status in this group ticks "Échec", so saving marks the matched card as a
                 ' wrong mobile.
-                Case MessageStatus.Read,
-                     MessageStatus.Rejected,
+                Case MessageStatus.Rejected,
                      MessageStatus.Cancelled,
                      MessageStatus.Expired
 

@@ -76,7 +76,7 @@ Public Class frmSMSBatchList
         ' alimente la grille avec les envois correspondant aux critères de recherche
 
         Dim gridRow As Row
-        Dim sdk = New sent.SentService("sms.account@company.example", "<ESENDEX_PASSWORD>")
+        Dim sdk = New sent.SentService(System.Configuration.ConfigurationManager.AppSettings("EsendexUser"), System.Configuration.ConfigurationManager.AppSettings("EsendexPassword"))
 
         Using dataContext = New dcFidelDataContext(gDBConfigMgr.cxString)
 
@@ -124,10 +124,10 @@ Public Class frmSMSBatchList
                                 CType(9, MessageStatus)
                             ' en attente
                             pp += 1
-                        Case CType(2, MessageStatus)
+                        Case CType(2, MessageStatus), CType(3, MessageStatus)
                             ' succès
                             ss += 1
-                        Case CType(3, MessageStatus), CType(5, MessageStatus), CType(8, MessageStatus), CType(10, MessageStatus), CType(11, MessageStatus)
+                        Case CType(5, MessageStatus), CType(8, MessageStatus), CType(10, MessageStatus), CType(11, MessageStatus)
                             ' échec
                             ff += 1
                         Case CType(4, MessageStatus)
@@ -165,15 +165,15 @@ Public Class frmSMSBatchList
 
                     End Select
 
-                    ' The counts are written inside the message loop, so a campaign with no
-                    ' messages leaves these five cells empty.
-                    gridRow(colDef.nbrSuccess) = ss
-                    gridRow(colDef.nbrOptOut) = oo
-                    gridRow(colDef.nbrEchec) = ff
-                    gridRow(colDef.nbrAttente) = pp
-                    gridRow(colDef.debug) = db
-
                 Next
+
+                ' The counts are written once the messages are counted, so a campaign with no
+                ' messages shows zeros.
+                gridRow(colDef.nbrSuccess) = ss
+                gridRow(colDef.nbrOptOut) = oo
+                gridRow(colDef.nbrEchec) = ff
+                gridRow(colDef.nbrAttente) = pp
+                gridRow(colDef.debug) = db
 
             Next
 

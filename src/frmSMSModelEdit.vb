@@ -91,11 +91,11 @@ Public Class frmSMSModelEdit
 
     Private Sub txtSMSContent_TextChanged(sender As Object, e As EventArgs) Handles txtSMSContent.TextChanged
         ' Text between square brackets is left out of the count and each CRLF counts as one
-        ' character, so "Bonjour" plus a line break gives 8. A 200-character text shows 200 \ 160
-        ' + 1 = 2 SMS.
+        ' character, so "Bonjour" plus a line break gives 8. A 200-character text shows (200 - 1) \
+        ' 160 + 1 = 2 SMS, and a 160-character text 1 SMS.
         Dim nbrCars As Integer = Regex.Replace(txtSMSContent.Text, "(?<=)(\[.*?\])(?=)", "").Replace(vbCrLf, vbCr).Length
         lblNbrCars.Text = nbrCars.ToString()
-        lblNbrSMS.Text = String.Format("({0} SMS)", nbrCars \ 160 + 1)
+        lblNbrSMS.Text = String.Format("({0} SMS)", (nbrCars - 1) \ 160 + 1)
 
     End Sub
 

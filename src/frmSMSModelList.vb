@@ -104,6 +104,7 @@ Public Class frmSMSModelList
 
     Private Sub chkDisplayInactive_CheckedChanged(sender As Object, e As EventArgs) Handles chkDisplayInactive.CheckedChanged
         FilterModelList()
+        RefreshBt()
     End Sub
 
     Private Sub btEditSMSModel_Click(sender As Object, e As EventArgs) Handles btEditSMSModel.Click

@@ -14,8 +14,8 @@ Public Class CarteTests
         Return ui
     End Function
 
-    ' Fixed rates as the options write them in the culture of the till.
-    Private ReadOnly Rates As String = (0.05).ToString("p") & "|" & (0.1).ToString("p")
+    ' Fixed rates as the options list them.
+    Private ReadOnly Rates As String = "5 %|10 %"
 
     <Fact>
     Public Sub J1_NewCardIsSavedWithItsFieldsRateOptInsAndPlaceholderAddress()
@@ -58,7 +58,7 @@ Public Class CarteTests
         TestDb.Exec("UPDATE CarteFidel SET moisNaiss = 1225, isWrongMobile = 1 WHERE id = @p0", id)
         TestDb.Exec("INSERT INTO CodePostal (cp, ville) VALUES ('69001', 'LYON')")
         Edit(Sub(f)
-                 Assert.Equal({"Durand", "25", "12", (0.05).ToString("p")}, {f.tbNom.Text, f.tbJourNaiss.Text, f.tbMoisNaiss.Text, f.cbTauxFixe.Text})
+                 Assert.Equal({"Durand", "25", "12", "5 %"}, {f.tbNom.Text, f.tbJourNaiss.Text, f.tbMoisNaiss.Text, f.cbTauxFixe.Text})
                  Assert.True(f.lblInvalidMobile.Visible)
                  f.btPrint.PerformClick()
                  f.tbCodePostal.Focus()
@@ -77,6 +77,7 @@ Public Class CarteTests
         Assert.True(c.isMailOptOut AndAlso c.dateModifOptOutMail.HasValue)
         Assert.False(c.dateModifOptOutSMS.HasValue)
         Assert.Equal(1225S, c.moisNaiss)
+        Assert.Equal(0.05D, c.txFixe)
         Assert.Equal(CInt(Syvoza.slCommun.EtiqPrintOpt.Print1), c.printOpt)
     End Sub
 
@@ -161,7 +162,11 @@ Public Class CarteTests
                                                        End Function
         Edit(Sub(f)
                  f.tbNom.Text = "Martin"
+                 f.tbEmail.Focus()
                  f.tbEmail.Text = "pas-un-mail"
+                 ' F8 saves only once the field being left accepts its value.
+                 GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.F8)})
+                 Assert.Equal(DialogResult.None, f.DialogResult)
                  f.tbTelMobile.Text = "0600000000"
                  f.ValidateChildren()
                  Assert.Equal(Syvoza.slFidele.My.Resources.ErrorAdresseEmailInvalide, f.err.GetError(f.tbEmail))
@@ -175,5 +180,23 @@ Public Class CarteTests
                  f.btOK.PerformClick()
              End Sub)
         Assert.Equal("KO", Card(1).mobileValidationStatus)
+    End Sub
+
+    <Fact>
+    Public Sub TheValidateButtonChecksTheMobileInManualMode()
+        Syvoza.slFidele.defs.mobileValidationMode = Syvoza.slFidele.defs.MailAndMobileValidation.Manual
+        Syvoza.slFidele.defs.MobileValidationHandler = Function(text As String, ByRef message As String, ByRef status As String)
+                                                           status = "OK " & text
+                                                           Return 0
+                                                       End Function
+        Edit(Sub(f)
+                 f.tbNom.Text = "Martin"
+                 f.tbTelMobile.Text = "0612345678"
+                 f.ValidateChildren()
+                 f.btValidateMail.PerformClick()
+                 Assert.True(f.pbMobileValidation.Visible)
+                 f.btOK.PerformClick()
+             End Sub)
+        Assert.Equal("OK 0612345678", Card(1).mobileValidationStatus)
     End Sub
 End Class

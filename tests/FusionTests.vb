@@ -51,6 +51,36 @@ Public Class FusionTests
     End Sub
 
     <Fact>
+    Public Sub AMergeThatFailsChangesNothingAndTheOtherWayMerges()
+        Dim m1 As Integer = AddCard("Martin", "Anne")
+        Dim m2 As Integer = AddCard("MARTIN", "anne")
+        TestDb.Exec("UPDATE CarteFidel SET nbrPassages = 3 WHERE id IN (@p0, @p1)", m1, m2)
+        TestDb.Exec("INSERT INTO ticket (id, idFidel) VALUES (7, @p0)", m2)
+        ' A card that has received an SMS cannot be deleted.
+        TestDb.Exec("INSERT INTO SMSModele (id, nom) VALUES (1, 'Soldes'); INSERT INTO SMSBatch (id, idBatch, idModele, dateCreation, dateEnvoi) VALUES (1, 'x', 1, @p1, @p1); " &
+                    "INSERT INTO SMSBatchFidel (IdBatch, idCarteFidel) VALUES (1, @p0)", m1, Now)
+        Using ui As New UiScript, frm As New frmMergeFidel
+            ui.On(Of frmMergeFidel)(Sub(f)
+                                        f.btFilter.PerformClick()
+                                        f.fgFidel2.Select(2, 1)
+                                        f.btMerge.PerformClick()
+                                    End Sub).Message()
+            ui.Again(Of frmMergeFidel)(Sub(f)
+                                           Assert.NotNull(Card(m1))
+                                           Assert.Equal(3, Card(m2).nbrPassages)
+                                           f.fgFidel.Select(2, 1)
+                                           f.btMerge.PerformClick()
+                                           f.btClose.PerformClick()
+                                       End Sub)
+            frm.ShowDialog()
+            Assert.StartsWith("Erreur lors de la fusion", ui.Messages.Single)
+        End Using
+        Assert.Null(Card(m2))
+        Assert.Equal(6, Card(m1).nbrPassages)
+        Assert.Equal(m1, CInt(TestDb.Exec("SELECT idFidel FROM ticket WHERE id = 7")))
+    End Sub
+
+    <Fact>
     Public Sub DuplicatesByNamePostalCodeAndAllCards()
         Dim ids As Integer() = {AddCard("Durand", "Paul"), AddCard("Martin", "Anne", cp:="75001"), AddCard("martin", "ANNE", cp:="75001"),
                                 AddCard("Martin", "Anne", cp:="69001"), AddCard("Zola", "Emile")}

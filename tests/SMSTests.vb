@@ -127,12 +127,13 @@ Public Class SMSTests
         Dim wrong As Integer = AddCard("Martin", "Anne", mobile:="06 12 34 56 78")
         Dim optOut As Integer = AddCard("Durand", "Paul", mobile:="0698765432")
         Dim ok As Integer = AddCard("Zola", "Emile", mobile:="0611111111")
-        Dim id As Integer = AddBatch({wrong, optOut, ok}, "33612345678;4;13", "0698765432;4;16", "33611111111;2;", "33600000000;2;")
+        Dim read As Integer = AddCard("Hugo", "Victor", mobile:="0633333333")
+        Dim id As Integer = AddBatch({wrong, optOut, ok, read}, "33612345678;4;13", "0698765432;4;16", "33611111111;2;", "33600000000;2;", "33633333333;3;")
         Using ui As New UiScript, frm As New frmSMSBatchDetail
             ui.On(Of frmSMSBatchDetail)(Sub(f)
                                             Dim g As C1FlexGrid = Ctl(Of C1FlexGrid)(f, "fgResult")
-                                            Assert.Equal(4, f.lastDataRow)
-                                            Assert.Equal({wrong, optOut, ok, 0}, Enumerable.Range(1, 4).Select(Function(r) CInt(g.Item(r, frmSMSBatchDetail.colDef.idFidel))))
+                                            Assert.Equal(5, f.lastDataRow)
+                                            Assert.Equal({wrong, optOut, ok, 0, read}, Enumerable.Range(1, 5).Select(Function(r) CInt(g.Item(r, frmSMSBatchDetail.colDef.idFidel))))
                                             Assert.Equal("Numéro erroné", g.Item(1, frmSMSBatchDetail.colDef.codeErreur))
                                             f.btSaveData.PerformClick()
                                             Ctl(Of Button)(f, "btClose").PerformClick()
@@ -142,6 +143,8 @@ Public Class SMSTests
         Assert.True(Card(wrong).isWrongMobile)
         Assert.True(Card(optOut).isOptOut AndAlso Not Card(optOut).isWrongMobile)
         Assert.False(Card(ok).isOptOut OrElse Card(ok).isWrongMobile)
+        ' A message read was delivered.
+        Assert.False(Card(read).isOptOut OrElse Card(read).isWrongMobile)
     End Sub
 
     <Fact>
@@ -167,9 +170,9 @@ Public Class SMSTests
                                       End Sub)
             frm.ShowDialog()
         End Using
-        ' Delivered; five waiting; code 16 opts out; four failures by status plus code 13. An unknown
-        ' code or none is not counted by the list, and the detail marks a missing reason failed.
-        Assert.Equal({1, 5, 1, 5}, list)
-        Assert.Equal({1, 5, 1, 7}, detail)
+        ' Delivered and read; five waiting; code 16 opts out; three failures by status plus code 13. An
+        ' unknown code or none is not counted by the list, and the detail marks a missing reason failed.
+        Assert.Equal({2, 5, 1, 4}, list)
+        Assert.Equal({2, 5, 1, 6}, detail)
     End Sub
 End Class

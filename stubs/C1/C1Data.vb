@@ -105,6 +105,8 @@ Namespace C1.Data
             End Get
             Set(ByVal value As String)
                 _sort = If(value, "")
+                ' A view already in use, such as a list's data source, takes the new order at once.
+                If _view IsNot Nothing AndAlso _view.Table.Columns.Count > 0 Then _view.Sort = _sort
             End Set
         End Property
 

@@ -66,6 +66,11 @@ Namespace SqlServerStandIn
 
         Public Overrides Sub Open()
             Inner.Open()
+            ' SQL Server enforces the schema's foreign keys; SQLite does only when each connection asks.
+            Using cmd As DbCommand = Inner.CreateCommand()
+                cmd.CommandText = "PRAGMA foreign_keys = ON"
+                cmd.ExecuteNonQuery()
+            End Using
         End Sub
 
         Public Overrides Sub Close()
