@@ -91,66 +91,66 @@ Public Class frmSMSBatchList
                 Order By b.dateCreation Select b, nomMod = b.SMSModele.nom).ToList()
             EndDatabaseSearch()
 
-            For Each eb In smsbList
+            For Each envoi In smsbList
                 gridRow = fgResult.Rows.Add()
-                gridRow(colDef.id) = eb.b.id
-                gridRow(colDef.idBatch) = eb.b.idBatch
-                gridRow(colDef.nom) = eb.b.nom
-                gridRow(colDef.nomModele) = eb.nomMod
-                gridRow(colDef.dateCreation) = eb.b.dateCreation
-                gridRow(colDef.dateEnvoi) = eb.b.dateEnvoi
-                gridRow(colDef.nbrClients) = eb.b.nombreClients
-                gridRow(colDef.nbrSMS) = eb.b.nombreSMS
+                gridRow(colDef.id) = envoi.b.id
+                gridRow(colDef.idBatch) = envoi.b.idBatch
+                gridRow(colDef.nom) = envoi.b.nom
+                gridRow(colDef.nomModele) = envoi.nomMod
+                gridRow(colDef.dateCreation) = envoi.b.dateCreation
+                gridRow(colDef.dateEnvoi) = envoi.b.dateEnvoi
+                gridRow(colDef.nbrClients) = envoi.b.nombreClients
+                gridRow(colDef.nbrSMS) = envoi.b.nombreSMS
 
                 ' One provider call is made per campaign row, so fill time grows with the number
                 ' of campaigns.
                 Dim batchListResult As sent.SentMessageCollection = _
-                    sdk.GetBatchMessages(New Guid(eb.b.idBatch))
+                    sdk.GetBatchMessages(New Guid(envoi.b.idBatch))
 
-                Dim ss As Integer = 0
-                Dim oo As Integer = 0
-                Dim ff As Integer = 0
-                Dim pp As Integer = 0
+                Dim nbrSuccess As Integer = 0
+                Dim nbrOptOut As Integer = 0
+                Dim nbrEchec As Integer = 0
+                Dim nbrAttente As Integer = 0
                 ' The header is always present, so the debug text is never empty once a message
                 ' exists.
-                Dim db As String = "Événements non traités:" & vbNewLine
+                Dim debugText As String = "Événements non traités:" & vbNewLine
 
                 For Each msg As sent.SentMessage In batchListResult.Messages
                     Select Case msg.Status
-                        Case CType(0, MessageStatus),
-                                CType(1, MessageStatus),
-                                CType(6, MessageStatus),
-                                CType(7, MessageStatus),
-                                CType(9, MessageStatus)
+                        Case MessageStatus.Submitted,
+                                MessageStatus.Sending,
+                                MessageStatus.SendAttempt,
+                                MessageStatus.Retrying,
+                                MessageStatus.Unknown
                             ' en attente
-                            pp += 1
-                        Case CType(2, MessageStatus), CType(3, MessageStatus)
+                            nbrAttente += 1
+                        Case MessageStatus.Delivered, MessageStatus.Read
                             ' succès
-                            ss += 1
-                        Case CType(5, MessageStatus), CType(8, MessageStatus), CType(10, MessageStatus), CType(11, MessageStatus)
+                            nbrSuccess += 1
+                        Case MessageStatus.Rejected, MessageStatus.Cancelled, MessageStatus.Expired, CType(11, MessageStatus)
                             ' échec
-                            ff += 1
-                        Case CType(4, MessageStatus)
+                            nbrEchec += 1
+                        Case MessageStatus.Failed
                             ' échec ou opt out selon le code
 
                             If msg.FailureReason IsNot Nothing Then
-                                ' Status 4 is split by the failure code. Other codes only go to
+                                ' Failed is split by the failure code. Other codes only go to
                                 ' the debug text and are not counted.
                                 Select Case msg.FailureReason.Code
 
                                     Case 13
-                                        ff += 1
+                                        nbrEchec += 1
                                     Case 16
-                                        oo += 1
+                                        nbrOptOut += 1
                                     Case Else
-                                        db = db + String.Format("Status: {0} - Code {1} unknown", _
+                                        debugText = debugText + String.Format("Status: {0} - Code {1} unknown", _
                                                                 msg.Status, _
                                                                 msg.FailureReason.Code _
                                         ) + vbNewLine
 
                                 End Select
                             Else
-                                db = db + String.Format("Status: {0} - no failure reason", _
+                                debugText = debugText + String.Format("Status: {0} - no failure reason", _
                                                         msg.Status _
                                                         ) + vbNewLine
                             End If
@@ -158,7 +158,7 @@ Public Class frmSMSBatchList
                         ' Statuses not listed above are counted nowhere, so the four counts can
                         ' add up to less than the messages.
                         Case Else
-                            db = db + String.Format("Status: {0} unknown", _
+                            debugText = debugText + String.Format("Status: {0} unknown", _
                                                     msg.Status _
                                                     ) + vbNewLine
 
@@ -169,11 +169,11 @@ Public Class frmSMSBatchList
 
                 ' The counts are written once the messages are counted, so a campaign with no
                 ' messages shows zeros.
-                gridRow(colDef.nbrSuccess) = ss
-                gridRow(colDef.nbrOptOut) = oo
-                gridRow(colDef.nbrEchec) = ff
-                gridRow(colDef.nbrAttente) = pp
-                gridRow(colDef.debug) = db
+                gridRow(colDef.nbrSuccess) = nbrSuccess
+                gridRow(colDef.nbrOptOut) = nbrOptOut
+                gridRow(colDef.nbrEchec) = nbrEchec
+                gridRow(colDef.nbrAttente) = nbrAttente
+                gridRow(colDef.debug) = debugText
 
             Next
 

@@ -3,7 +3,7 @@
 ' "EsendexSentFolder", one line "phone;status;failureCode" per message (status as number or name).
 
 Namespace com.esendex.sdk.core
-    ' Numbers as read by frmSMSBatchList: 0,1,6,7,9 waiting; 2,3 success; 5,8,10 failure; 4 split by code.
+    ' Numbered as the gateway sends them; frmSMSBatchList also counts 11, which has no name here, as a failure.
     Public Enum MessageStatus
         Submitted = 0
         Sending = 1
