@@ -195,7 +195,7 @@ Public Class frmClient
 
     Protected Overridable Sub ValidateForm()
         Dim resetAdr As Boolean = False
-        Dim TxFixeDec, txFixePercent As Decimal
+        Dim txFixePercent As Decimal
         txFixePercent = 0
 
         If gModuleExtFidel IsNot Nothing AndAlso gModuleExtFidel.IsInternalNumMandatory AndAlso tbNumInterne.Text.Length = 0 Then
@@ -260,8 +260,7 @@ Public Class frmClient
         If pnlTauxFixe.Visible AndAlso cbTauxFixe.SelectedIndex > 0 Then
             ' A list item such as "5 %" is stored as the fraction 0.05. Index 0 is "<Aucun>" and
             ' stores 0.
-            TxFixeDec = CDec(cbTauxFixe.Text.Replace("%", "").Trim)
-            txFixePercent = TxFixeDec / 100
+            txFixePercent = CDec(cbTauxFixe.Text.Replace("%", "").Trim) / 100
         End If
 
 
@@ -277,12 +276,12 @@ Public Class frmClient
 
         If tbNaissInvisible.Value Is DBNull.Value Then
             ' Stores NULL rather than 0 when no birthday is given.
-            currentFidel.moisNaiss = CType(Nothing, Short?)
+            currentFidel.moisNaiss = Nothing
         Else
             currentFidel.moisNaiss = CShort(tbNaissInvisible.Value)
         End If
         If tbAnneeNaiss.Value Is DBNull.Value Then
-            currentFidel.anneeNaiss = CType(Nothing, Short?)
+            currentFidel.anneeNaiss = Nothing
         Else
             currentFidel.anneeNaiss = CShort(tbAnneeNaiss.Value)
         End If
@@ -537,27 +536,27 @@ Public Class frmClient
 
 #Region "Form"
 
-    Private Sub frmClient0_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
+    Private Sub frmClient_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
 
-        If CStr(e.KeyChar) = Chr(13) Then 'vbEnter
+        If e.KeyChar = vbCr Then
             ' Enter acts as Tab for fields whose tab order lies from cbIntitule up to, but not
             ' including, tbObs.
             If Me.ActiveControl.TabIndex >= cbIntitule.TabIndex And Me.ActiveControl.TabIndex < tbObs.TabIndex Then
                 SendKeys.Send(vbTab)
-                e.Handled = CBool(vbTrue)
+                e.Handled = True
             End If
             If Me.ActiveControl Is tbObs Then
                 ' Moving focus to OK first runs the validation of the field being left, so its
                 ' bound value reaches currentFidel before ValidateForm reads it.
                 Me.ActiveControl = btOK
                 ValidateForm()
-                e.Handled = CBool(vbTrue)
+                e.Handled = True
             End If
         End If
 
     End Sub
 
-    Private Sub frmClient0_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmClient_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.F8 Then
             Me.ActiveControl = btOK
             ' A field that refuses its value disables OK; F8, like OK, then saves nothing.
