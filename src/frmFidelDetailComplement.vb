@@ -47,7 +47,7 @@ Public Class frmFidelDetailComplement
         Return JsonConvert.SerializeObject(dico)
     End Function
 
-    Private Sub frm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmFidelDetailComplement_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         If e.KeyCode = Keys.End Then
             ' Setting DialogResult closes the modal dialog as if OK had been clicked.

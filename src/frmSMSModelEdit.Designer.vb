@@ -36,7 +36,7 @@ Partial Class  frmSMSModelEdit
         Me.Label2 = New System.Windows.Forms.Label()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.lstKeywords = New System.Windows.Forms.ListBox()
-        Me.btAddKeywork = New System.Windows.Forms.Button()
+        Me.btAddKeyword = New System.Windows.Forms.Button()
         Me.Label4 = New System.Windows.Forms.Label()
         Me.lblNbrCars = New System.Windows.Forms.Label()
         Me.lblNbrSMS = New System.Windows.Forms.Label()
@@ -126,14 +126,14 @@ Partial Class  frmSMSModelEdit
         Me.lstKeywords.Size = New System.Drawing.Size(203, 160)
         Me.lstKeywords.TabIndex = 12
         '
-        'btAddKeywork
+        'btAddKeyword
         '
-        Me.btAddKeywork.Location = New System.Drawing.Point(286, 152)
-        Me.btAddKeywork.Name = "btAddKeywork"
-        Me.btAddKeywork.Size = New System.Drawing.Size(25, 25)
-        Me.btAddKeywork.TabIndex = 13
-        Me.btAddKeywork.Text = "<"
-        Me.btAddKeywork.UseVisualStyleBackColor = True
+        Me.btAddKeyword.Location = New System.Drawing.Point(286, 152)
+        Me.btAddKeyword.Name = "btAddKeyword"
+        Me.btAddKeyword.Size = New System.Drawing.Size(25, 25)
+        Me.btAddKeyword.TabIndex = 13
+        Me.btAddKeyword.Text = "<"
+        Me.btAddKeyword.UseVisualStyleBackColor = True
         '
         'Label4
         '
@@ -208,7 +208,7 @@ Partial Class  frmSMSModelEdit
         Me.Controls.Add(Me.lblNbrSMS)
         Me.Controls.Add(Me.lblNbrCars)
         Me.Controls.Add(Me.Label4)
-        Me.Controls.Add(Me.btAddKeywork)
+        Me.Controls.Add(Me.btAddKeyword)
         Me.Controls.Add(Me.lstKeywords)
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.Label2)
@@ -233,7 +233,7 @@ Partial Class  frmSMSModelEdit
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents lstKeywords As System.Windows.Forms.ListBox
-    Friend WithEvents btAddKeywork As System.Windows.Forms.Button
+    Friend WithEvents btAddKeyword As System.Windows.Forms.Button
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents lblNbrCars As System.Windows.Forms.Label
     Friend WithEvents lblNbrSMS As System.Windows.Forms.Label

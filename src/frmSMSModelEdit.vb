@@ -81,7 +81,7 @@ Public Class frmSMSModelEdit
         DialogResult = DialogResult.OK
     End Sub
 
-    Private Sub btAddKeywork_Click(sender As Object, e As EventArgs) Handles btAddKeywork.Click
+    Private Sub btAddKeyword_Click(sender As Object, e As EventArgs) Handles btAddKeyword.Click
         AddKeywordToContent()
     End Sub
 
@@ -93,7 +93,7 @@ Public Class frmSMSModelEdit
         ' Text between square brackets is left out of the count and each CRLF counts as one
         ' character, so "Bonjour" plus a line break gives 8. A 200-character text shows (200 - 1) \
         ' 160 + 1 = 2 SMS, and a 160-character text 1 SMS.
-        Dim nbrCars As Integer = Regex.Replace(txtSMSContent.Text, "(?<=)(\[.*?\])(?=)", "").Replace(vbCrLf, vbCr).Length
+        Dim nbrCars As Integer = Regex.Replace(txtSMSContent.Text, "\[.*?\]", "").Replace(vbCrLf, vbCr).Length
         lblNbrCars.Text = nbrCars.ToString()
         lblNbrSMS.Text = String.Format("({0} SMS)", (nbrCars - 1) \ 160 + 1)
 

@@ -42,7 +42,7 @@ Public Class SMSTests
                                           f.txtSMSContent.Text = "Bonjour [interne]" & vbCrLf
                                           f.txtSMSContent.SelectionStart = 8
                                           f.lstKeywords.SelectedIndex = f.lstKeywords.FindStringExact("Prenom")
-                                          f.btAddKeywork.PerformClick()
+                                          f.btAddKeyword.PerformClick()
                                           nbrCars = f.lblNbrCars.Text
                                           f.txtSMSContent.Text &= New String("x"c, 160)
                                           nbrSMS = f.lblNbrSMS.Text
