@@ -153,7 +153,7 @@ Public Class cBonAchatMgr
                 ' The negative ticket id records which ticket released this voucher, so
                 ' RepriseBonsVente can find it again by searching for -idTicket. A released
                 ' voucher no longer matches the positive id in GetBonsUsedByTicketId.
-                bon.idTicket = 0 - idTicket
+                bon.idTicket = -idTicket
             Next
             db.SubmitChanges()
         End Using
@@ -188,7 +188,7 @@ Public Class cBonAchatMgr
     ''' <remarks></remarks>
     Public Shared Function GetBonsUsedByTicketId(ByVal idTicket As Integer) As List(Of BonAchat)
         Using db As New dcFidelDataContext(gDBConfigMgr.cxString)
-            Return db.BonAchats.Where(Function(b) CBool(b.idTicket = idTicket)).ToList
+            Return db.BonAchats.Where(Function(b) b.idTicket = idTicket).ToList
         End Using
     End Function
 

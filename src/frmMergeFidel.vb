@@ -322,8 +322,7 @@ Public Class frmMergeFidel
     End Sub
 
     Private Sub fgFidel_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fgFidel.DoubleClick
-        Dim frm As New frmFidelInfo
-        Using (frm)
+        Using frm As New frmFidelInfo
             If frm.PrepareData(fgFidel.Item(fgFidel.RowSel, 0), New ucFidelAucun, Nothing, New ArrayList, New ArrayList) Then
                 frm.ShowDialog()
             End If
@@ -331,8 +330,7 @@ Public Class frmMergeFidel
     End Sub
 
     Private Sub fgFidel2_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fgFidel2.DoubleClick
-        Dim frm As New frmFidelInfo
-        Using (frm)
+        Using frm As New frmFidelInfo
             If frm.PrepareData(fgFidel2.Item(fgFidel2.RowSel, 0), New ucFidelAucun, Nothing, New ArrayList, New ArrayList) Then
                 frm.ShowDialog()
             End If
