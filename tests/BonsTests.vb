@@ -22,7 +22,7 @@ Public Class BonsTests
     End Function
 
     <Fact>
-    Public Sub J6_CreateBonSavesTheVoucherWithItsEanCode()
+    Public Sub CreateBonSavesTheVoucherWithItsEanCode()
         Dim idCarte As Integer = AddCard("Martin", "Anne")
         Dim idBon As Integer
         Assert.Null(cBonAchatMgr.CreateBon(idCarte, "Bon fidélité", 10D, 0D, Now.Date.AddDays(30), 50D, idBon))
@@ -38,7 +38,7 @@ Public Class BonsTests
     End Sub
 
     <Fact>
-    Public Sub J6_CreateBonsCreatesAPackOfCodedVouchersWithoutCard()
+    Public Sub CreateBonsCreatesAPackOfCodedVouchersWithoutCard()
         Assert.Null(cBonAchatMgr.CreateBons(3, "Lot", 0D, 0.15D, Nothing, 20D))
         Using dc As New dcFidelDataContext(gDBConfigMgr.cxString)
             Dim bons As List(Of BonAchat) = dc.BonAchats.ToList
@@ -52,7 +52,7 @@ Public Class BonsTests
     End Sub
 
     <Fact>
-    Public Sub J6_ImportInsertsEveryLineAndCodesTheOnesWithoutCode()
+    Public Sub ImportInsertsEveryLineAndCodesTheOnesWithoutCode()
         Dim idCarte As Integer = AddCard("Martin", "Anne")
         Dim file As String = WriteCsv("code_bon;id_client;label;montant;pourcent;date_expiration;montant_min",
                                       "PROMO1;" & idCarte & ";Promo;5;;20271231;10",
@@ -79,7 +79,7 @@ Public Class BonsTests
     End Sub
 
     <Fact>
-    Public Sub J7_UsableVouchersOfACard()
+    Public Sub UsableVouchersOfACard()
         Dim idCarte As Integer = AddCard("Martin", "Anne")
         Dim usable As BonAchat = AddBon(idCarte, 10D)
         Dim noExpiry As BonAchat = AddBon(idCarte, 5D, expires:=Nothing)
@@ -113,7 +113,7 @@ Public Class BonsTests
     End Function
 
     <Fact>
-    Public Sub J7_TicketVouchersAreUsedCancelledAndRestored()
+    Public Sub TicketVouchersAreUsedCancelledAndRestored()
         Dim b1 As BonAchat = UsedByTicket42()(0)
         Assert.True(cBonAchatMgr.GetBonById(b1.Id).isUtilise)
         Assert.Equal(2, cBonAchatMgr.GetBonsUsedByTicketId(42).Count)
@@ -156,7 +156,7 @@ Public Class BonsTests
     End Sub
 
     <Fact>
-    Public Sub J8_VouchersPrintOnTheSaleTicketAndOnTheirOwnTicket()
+    Public Sub VouchersPrintOnTheSaleTicketAndOnTheirOwnTicket()
         Dim idCarte As Integer = AddCard("Martin", "Anne")
         Dim idBon As Integer
         cBonAchatMgr.CreateBon(idCarte, "Bon fidélité", 10D, 0D, Now.Date.AddDays(30), 0D, idBon)

@@ -35,7 +35,7 @@ Public Class CaisseTests
     End Function
 
     <Fact>
-    Public Sub J3_CardFoundByNumberIsShownAndTaken()
+    Public Sub CardFoundByNumberIsShownAndTaken()
         Dim id As Integer = AddCard("Martin", "Anne", mobile:="0612345678")
         Using ui As New UiScript, mgr As New cFidelMgr
             ui.On(Search(id.ToString)).On(Answer(DialogResult.OK))
@@ -46,7 +46,7 @@ Public Class CaisseTests
     End Sub
 
     <Fact>
-    Public Sub J3_NameSearchWithSeveralMatchesDropsNotThisClient()
+    Public Sub NameSearchWithSeveralMatchesDropsNotThisClient()
         Dim anne As Integer = AddCard("Martin", "Anne", cp:="75001")
         Dim paul As Integer = AddCard("Martin", "Paul", cp:="75002")
         AddCard("Durand", "Marc")
@@ -71,7 +71,7 @@ Public Class CaisseTests
     End Sub
 
     <Fact>
-    Public Sub J3_F2CreatesTheCardFromTheSearch()
+    Public Sub F2CreatesTheCardFromTheSearch()
         Using ui As New UiScript, mgr As New cFidelMgr
             ui.On(Of frmRechFidel)(Sub(f) f.btCreate.PerformClick()) _
               .On(Of frmClient)(Sub(f)
@@ -86,7 +86,7 @@ Public Class CaisseTests
     End Sub
 
     <Fact>
-    Public Sub J4_FixedRateIsAppliedToTheSaleAndUndoneWithoutTheCard()
+    Public Sub FixedRateIsAppliedToTheSaleAndUndoneWithoutTheCard()
         Dim id As Integer = AddCard("Martin", "Anne", txFixe:=0.1D)
         TestDb.Exec("UPDATE CarteFidel SET numInterne = 'A-12', adr2 = 'Bât. B', cp = '75001', ville = 'PARIS' WHERE id = @p0", id)
         Dim lines As SortedList = Sale()
@@ -130,7 +130,7 @@ Public Class CaisseTests
     End Sub
 
     <Fact>
-    Public Sub J5_TicketPrintsTheCardItsDiscountAndFormula()
+    Public Sub TicketPrintsTheCardItsDiscountAndFormula()
         Dim id As Integer = AddCard("Martin", "Anne", txFixe:=0.1D)
         Using ui As New UiScript, mgr As New cFidelMgr
             mgr.SetData(Sale())

@@ -18,7 +18,7 @@ Public Class CarteTests
     Private ReadOnly Rates As String = "5 %|10 %"
 
     <Fact>
-    Public Sub J1_NewCardIsSavedWithItsFieldsRateOptInsAndPlaceholderAddress()
+    Public Sub NewCardIsSavedWithItsFieldsRateOptInsAndPlaceholderAddress()
         gGlobalOptions.TauxFidelFixes = Rates
         Dim id As Integer
         Edit(Sub(f)
@@ -52,7 +52,7 @@ Public Class CarteTests
     End Sub
 
     <Fact>
-    Public Sub J2_EditReloadsSavesAndAChangedMobileForcesTheSmsOptOut()
+    Public Sub EditReloadsSavesAndAChangedMobileForcesTheSmsOptOut()
         gGlobalOptions.TauxFidelFixes = Rates
         Dim id As Integer = AddCard("Durand", "Paul", mobile:="0611111111", txFixe:=0.05D)
         TestDb.Exec("UPDATE CarteFidel SET moisNaiss = 1225, isWrongMobile = 1 WHERE id = @p0", id)

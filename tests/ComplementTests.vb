@@ -2,7 +2,7 @@ Public Class ComplementTests
     Inherits DbTest
 
     <Fact>
-    Public Sub J14_ComplementIsEditedAndKeptAsJson()
+    Public Sub ComplementIsEditedAndKeptAsJson()
         Using ui As New UiScript, frm As New frmFidelDetailComplement
             frm.Complement = "{""Passant"":""2"",""GrosGrain"":""rouge"",""Ajustement"":""1 cm""}"
             ui.On(Of frmFidelDetailComplement)(Sub(f)
@@ -16,7 +16,7 @@ Public Class ComplementTests
     End Sub
 
     <Fact>
-    Public Sub J14_ReadOnlyModeOnlyCloses()
+    Public Sub ReadOnlyModeOnlyCloses()
         Using ui As New UiScript, frm As New frmFidelDetailComplement
             ui.On(Of frmFidelDetailComplement)(Sub(f)
                                                    Assert.False(f.btOK.Visible)

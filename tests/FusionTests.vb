@@ -10,7 +10,7 @@ Public Class FusionTests
     End Sub
 
     <Fact>
-    Public Sub J9_DuplicatesAreShownDetailedAndMerged()
+    Public Sub DuplicatesAreShownDetailedAndMerged()
         Dim durand As Integer = AddCard("Durand", "Paul")
         Dim m1 As Integer = AddCard("Martin", "Anne", cp:="75001")
         Dim m2 As Integer = AddCard("MARTIN", "anne", cp:="75002")

@@ -23,7 +23,7 @@ Public Class SMSTests
     End Function
 
     <Fact>
-    Public Sub J10_ModelsAreAddedWithKeywordsCountedAndDeactivated()
+    Public Sub ModelsAreAddedWithKeywordsCountedAndDeactivated()
         Dim nbrCars As String = "", nbrSMS As String = ""
         Using ui As New UiScript, frm As New frmSMSModelList
             ui.On(Of frmSMSModelList)(Sub(f)
@@ -67,7 +67,7 @@ Public Class SMSTests
     End Sub
 
     <Fact>
-    Public Sub J11_NoSendWithoutAnSmsSubscription()
+    Public Sub NoSendWithoutAnSmsSubscription()
         AddModel("Soldes")
         Using ui As New UiScript, frm As New frmSMSModelList
             ui.On(Of frmSMSModelList)(Sub(f)
@@ -80,7 +80,7 @@ Public Class SMSTests
     End Sub
 
     <Fact>
-    Public Sub J11_SendIsPreparedWithModelNameAndSchedule()
+    Public Sub SendIsPreparedWithModelNameAndSchedule()
         Syvoza.slFidele.defs.gSMSCode = "ABONNE-TEST"
         AddModel("Ancien", inactif:=True)
         Dim soldes As Integer = AddModel("Soldes")
@@ -108,7 +108,7 @@ Public Class SMSTests
     End Sub
 
     <Fact>
-    Public Sub J12_SendsAreListedWithTheGatewayCounts()
+    Public Sub SendsAreListedWithTheGatewayCounts()
         AddBatch({}, "33611111111;2;", "33622222222;0;", "33633333333;4;16", "33644444444;4;13", "33655555555;Rejected;")
         Using ui As New UiScript, frm As New frmSMSBatchList
             ui.On(Of frmSMSBatchList)(Sub(f)
@@ -123,7 +123,7 @@ Public Class SMSTests
     End Sub
 
     <Fact>
-    Public Sub J13_SendMessagesAreMatchedToCardsAndSaved()
+    Public Sub SendMessagesAreMatchedToCardsAndSaved()
         Dim wrong As Integer = AddCard("Martin", "Anne", mobile:="06 12 34 56 78")
         Dim optOut As Integer = AddCard("Durand", "Paul", mobile:="0698765432")
         Dim ok As Integer = AddCard("Zola", "Emile", mobile:="0611111111")
