@@ -82,7 +82,7 @@ GO
 CREATE TABLE SMSBatchFidel (
     id INT IDENTITY(1,1) PRIMARY KEY,
     IdBatch INT NOT NULL REFERENCES SMSBatch (id),
-    idCarteFidel INT NOT NULL REFERENCES CarteFidel (id)
+    idCarteFidel INT NOT NULL
 )
 GO
 

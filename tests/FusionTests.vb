@@ -17,6 +17,9 @@ Public Class FusionTests
         TestDb.Exec("UPDATE CarteFidel SET tel = '0102030405', nbrPassages = 3 WHERE id = @p0", m1)
         TestDb.Exec("UPDATE CarteFidel SET nbrPassages = 5 WHERE id = @p0", m2)
         TestDb.Exec("INSERT INTO ticket (id, idFidel) VALUES (7, @p0)", m1)
+        ' The merged-away card has received an SMS.
+        TestDb.Exec("INSERT INTO SMSModele (id, nom) VALUES (1, 'Soldes'); INSERT INTO SMSBatch (id, idBatch, idModele, dateCreation, dateEnvoi) VALUES (1, 'x', 1, @p1, @p1); " &
+                    "INSERT INTO SMSBatchFidel (IdBatch, idCarteFidel) VALUES (1, @p0)", m1, Now)
         Using ui As New UiScript, frm As New frmMergeFidel
             ui.On(Of frmMergeFidel)(Sub(f)
                                         Assert.Equal({"Nom", "Prénom", "CP"}, {f.fgFidel.Item(0, 1), f.fgFidel.Item(0, 2), f.fgFidel.Item(0, 3)})
@@ -56,9 +59,8 @@ Public Class FusionTests
         Dim m2 As Integer = AddCard("MARTIN", "anne")
         TestDb.Exec("UPDATE CarteFidel SET nbrPassages = 3 WHERE id IN (@p0, @p1)", m1, m2)
         TestDb.Exec("INSERT INTO ticket (id, idFidel) VALUES (7, @p0)", m2)
-        ' A card that has received an SMS cannot be deleted.
-        TestDb.Exec("INSERT INTO SMSModele (id, nom) VALUES (1, 'Soldes'); INSERT INTO SMSBatch (id, idBatch, idModele, dateCreation, dateEnvoi) VALUES (1, 'x', 1, @p1, @p1); " &
-                    "INSERT INTO SMSBatchFidel (IdBatch, idCarteFidel) VALUES (1, @p0)", m1, Now)
+        ' The database refuses to delete the first card.
+        TestDb.Exec("CREATE TRIGGER refus BEFORE DELETE ON CarteFidel WHEN old.id = (SELECT MIN(id) FROM CarteFidel) BEGIN SELECT RAISE(ABORT, 'refus'); END")
         Using ui As New UiScript, frm As New frmMergeFidel
             ui.On(Of frmMergeFidel)(Sub(f)
                                         f.btFilter.PerformClick()
